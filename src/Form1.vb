@@ -62,6 +62,7 @@ Public Class Form1
         TextBox1.Text = IPAdress
         ' 2. Ortsvorwahl
         Ortsvorwahl = IniFunctions.ReadString(EinstellungenIni, "Einstellungen", "Ortsvorwahl", "")
+        LookUpURL = IniFunctions.ReadString(EinstellungenIni, "Einstellungen", "LookUpURL", "")
         ' 3. SMTPServer
         SMTPServer = IniFunctions.ReadString(EinstellungenIni, "Einstellungen", "SMTPServer", "")
         ' 4. UserName
@@ -328,7 +329,7 @@ Public Class Form1
             GroupBox2.Text = "Telefonereignisse (" & ListView1.Items.Count & "):"
 
             ListView1.EnsureVisible(ListView1.Items.Count - 1)
-            NewPopupWindow(MSG)
+            If bPopups Then NewPopupWindow(MSG)
         End If
 
     End Sub

@@ -5,7 +5,8 @@ Module mod_Autostart
         Dim regkey As RegistryKey
         ' Run entries under HKCU start only for this user, and no admin rights are needed. An
         ' empty value counts as absent.
-        regkey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", False)
+        ' CreateSubKey opens the key that Windows always has, and makes it where it is missing.
+        regkey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
         If regkey.GetValue(name) IsNot Nothing AndAlso regkey.GetValue(name).ToString <> "" Then
             Return True
         Else

@@ -12,6 +12,10 @@ Module mod_Global
     Friend Password As String
     Friend bPopups As Boolean
     Friend bAutoSave As Boolean
+    ''' <summary>
+    ''' The address of the reverse-search service; LookUp puts the full number behind it.
+    ''' </summary>
+    Friend LookUpURL As String
     Friend EinstellungenIni As String = Path.Combine(Application.StartupPath, "Einstellungen.ini")
     Friend XMLFile As String = Path.Combine(Application.StartupPath, "AutoSave.xml")
     Friend arrValues As ArrayList
@@ -50,6 +54,24 @@ Module mod_Global
         Catch
         End Try
         Return ""
+    End Function
+
+    ''' <summary>
+    ''' Rückwärtssuche: the name and address that the service at LookUpURL holds for a number. A
+    ''' number without a leading 0 is a local one and gets the Ortsvorwahl in front.
+    ''' </summary>
+    Friend Function LookUp(ByVal Number As String) As String
+        If Number = String.Empty Then Return "Rufnummer unterdrückt"
+        If Not Number.StartsWith("0") Then Number = Ortsvorwahl & Number
+        Try
+            Dim oClient As New WebClient
+            oClient.Encoding = System.Text.Encoding.UTF8
+            Return oClient.DownloadString(LookUpURL & Number).Trim
+        Catch ex As WebException When TypeOf ex.Response Is HttpWebResponse AndAlso CType(ex.Response, HttpWebResponse).StatusCode = HttpStatusCode.NotFound
+            Return "Kein Eintrag in der Rückwärtssuche"
+        Catch
+            Return "Rückwärtssuche nicht erreichbar"
+        End Try
     End Function
 
     'Hier wird die WebCounter-Adresse aufgerufen
