@@ -36,7 +36,7 @@ Public Class Form2
         ' exception from Invoke is swallowed.
         If lblDetails.InvokeRequired Then
             Dim d As New myDelegate(AddressOf FillUpDetails)
-            Try : Me.Invoke(d) : Catch : End Try
+            Try : lblDetails.Invoke(d) : Catch : End Try
         Else
             Dim ThisCallInfo As CallInfo = CType(Me.Tag, CallInfo)
             Dim CallEntry As String

@@ -14,7 +14,7 @@ Module IniFunctions
     Private Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" ( _
             ByVal lpApplicationname As String, _
             ByVal lpKeyName As String, _
-            ByVal lsString As String, _
+            <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lsString As String, _
             ByVal lplFilename As String) As Integer
 
     Private Declare Function GetPrivateProfileString Lib "kernel32.dll" Alias "GetPrivateProfileStringA" ( _
@@ -33,7 +33,7 @@ Module IniFunctions
 
     Private Declare Function WritePrivateProfileSection Lib "kernel32.dll" Alias "WritePrivateProfileSectionA" _
         (ByVal lpAppName As String, _
-        ByVal lpString As String, _
+        <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpString As String, _
         ByVal lpFileName As String) As Integer
 
     ''' <summary>
