@@ -22,7 +22,7 @@ Public Class CallLogTests
                                         Enumerable.Range(0, 8).Except({1, 2}).Select(Function(i) main.ListView1.Items(3).SubItems(i).Text))
                            Assert.Equal("Telefonereignisse (5):", main.GroupBox2.Text)
                            Assert.Empty(main.ListOfForms)
-                           main.Dispose()
+                           StopMonitor(main, box)
                        End Using
                    End Sub)
     End Sub
@@ -50,7 +50,7 @@ Public Class CallLogTests
                            WaitFor(Function() first.tmrClose.Enabled)
                            Assert.False(first.tmrStopwatch.Enabled)
                            WaitFor(Function() main.ListOfForms.Count = 1 AndAlso main.ListOfForms(0) Is second)
-                           main.Dispose()
+                           StopMonitor(main, box)
                        End Using
                    End Sub)
     End Sub
@@ -66,7 +66,7 @@ Public Class CallLogTests
                            WaitFor(Function() main.ListView1.Items.Count = 2)
                            ' What Form1_FormClosing does with AutoSave=1.
                            mod_Global.Save(main.ListView1, XMLFile)
-                           main.Dispose()
+                           StopMonitor(main, box)
                        End Using
                    End Sub)
         OnUiThread(Sub()
@@ -80,7 +80,6 @@ Public Class CallLogTests
                        Assert.Equal("Telefonereignisse (0)", main.GroupBox2.Text)
                        mod_Global.Load(main.ListView1, XMLFile)
                        Assert.Equal("DISCONNECT", main.ListView1.Items(1).Text)
-                       main.Dispose()
                    End Sub)
     End Sub
 

@@ -21,7 +21,6 @@ Public Class FormTests
                        book.Button2.PerformClick()
                        Assert.Equal({"089555"}, book.ListBox1.Items.Cast(Of String))
                        Assert.Equal("-1", IniFunctions.ReadString(EinstellungenIni, "Entries", "0301234567", "-1"))
-                       book.Dispose()
                    End Sub)
     End Sub
 
@@ -68,7 +67,7 @@ Public Class FormTests
                            Assert.Equal("127.0.0.1", main.TextBox1.Text)
                            box.Accept()
                            WaitFor(Function() main.lblConnected.Text = "verbunden")
-                           main.Dispose()
+                           StopMonitor(main, box)
                        End Using
                    End Sub)
         Assert.Equal("127.0.0.1", IniFunctions.ReadString(EinstellungenIni, "Einstellungen", "FbIP", ""))

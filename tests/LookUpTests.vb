@@ -8,7 +8,7 @@ Public Class LookUpTests
         Dim service As New HttpListener
         service.Prefixes.Add("http://127.0.0.1:" & port & "/")
         service.Start()
-        Threading.Tasks.Task.Run(Sub()
+        Dim answering As New Threading.Thread(Sub()
                                      Do While service.IsListening
                                          Try
                                              Dim context As HttpListenerContext = service.GetContext()
@@ -23,7 +23,8 @@ Public Class LookUpTests
                                          Catch
                                          End Try
                                      Loop
-                                 End Sub)
+                                 End Sub) With {.IsBackground = True}
+        answering.Start()
         Return service
     End Function
 

@@ -26,7 +26,6 @@ Public Class RuleTests
                        Assert.Equal({"CALL;False;True;030*;*;PC Neustarten;;False;chef@example.org"},
                                     IniFunctions.GetValuesInSection(EinstellungenIni, "Rules").Cast(Of String))
                        Assert.Equal({"CALL;False;True;030*;*;PC Neustarten;;False;chef@example.org"}, arrValues.Cast(Of String))
-                       rules.Dispose()
                    End Sub)
     End Sub
 
@@ -55,7 +54,6 @@ Public Class RuleTests
                        Threading.Thread.Sleep(500)
                        Assert.False(File.Exists(marker("other")))
                        Assert.False(File.Exists(marker("call")))
-                       main.Dispose()
                    End Sub)
     End Sub
 
@@ -69,14 +67,14 @@ Public Class RuleTests
         Dim mail As String = Nothing
         Dim sink As New TcpListener(IPAddress.Loopback, 25)
         sink.Start()
-        Dim receiver = Threading.Tasks.Task.Run(Sub() mail = ReceiveMail(sink))
+        Dim receiver As New Threading.Thread(Sub() mail = ReceiveMail(sink))
+        receiver.Start()
         Try
             OnUiThread(Sub()
                            Dim main As Form1 = My.MyProject.Forms.Form1
                            main.CheckResolveRules(New CallInfo(FbLine(Ring)), "")
-                           main.Dispose()
                        End Sub)
-            Assert.True(receiver.Wait(10000))
+            Assert.True(receiver.Join(10000))
         Finally
             sink.Stop()
         End Try

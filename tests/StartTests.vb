@@ -18,8 +18,8 @@ Public Class StartTests
                        Using box As New FritzBoxPeer
                            box.Accept()
                            WaitFor(Function() main.lblConnected.Text = "verbunden")
+                           StopMonitor(main, box)
                        End Using
-                       main.Dispose()
                    End Sub)
     End Sub
 
@@ -34,7 +34,6 @@ Public Class StartTests
                        Dim version As String = FileVersionInfo.GetVersionInfo(GetType(Form1).Assembly.Location).FileVersion
                        Assert.Equal("v." & version, main.Button1.Text)
                        Assert.False(main.Button2.Visible)
-                       main.Dispose()
                    End Sub)
     End Sub
 
@@ -52,7 +51,6 @@ Public Class StartTests
                        Assert.True(main.CheckBox1.Checked)
                        main.CheckBox1.Checked = False
                        Assert.False(IsInAutostart(name))
-                       main.Dispose()
                    End Sub)
     End Sub
 

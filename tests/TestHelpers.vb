@@ -14,6 +14,15 @@ Friend Module TestHelpers
                                          body()
                                      Catch ex As Exception
                                          failure = ex
+                                     Finally
+                                         ' Popups still open would close at exit on another thread and make
+                                         ' a new main window there. The main window's tray icon is hidden
+                                         ' first: Mono's finalizer cannot remove it once X is gone.
+                                         For Each openForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                             If Not TypeOf openForm Is Form1 Then openForm.Dispose()
+                                         Next
+                                         My.MyProject.Forms.Form1.NotifyIcon1.Visible = False
+                                         My.MyProject.Forms.Form1 = Nothing
                                      End Try
                                  End Sub)
         worker.SetApartmentState(ApartmentState.STA)
@@ -38,10 +47,6 @@ Friend Module TestHelpers
         EinstellungenIni = Path.Combine(folder, "Einstellungen.ini")
         XMLFile = Path.Combine(folder, "AutoSave.xml")
         File.WriteAllLines(EinstellungenIni, iniLines)
-        ' Form1 reads its file version from FritzBoxMonitor.exe in Application.StartupPath, which
-        ' is the test host's folder in a test run.
-        Dim exe As String = Path.Combine(Application.StartupPath, "FritzBoxMonitor.exe")
-        If Not File.Exists(exe) Then File.Copy(GetType(CallInfo).Assembly.Location, exe)
         Return folder
     End Function
 
@@ -52,6 +57,15 @@ Friend Module TestHelpers
         Application.DoEvents()
         Return main
     End Function
+
+    ''' <summary>
+    ''' Ends a test's connection the way the program meets a lost one, so that the reader thread
+    ''' has stopped before the window is disposed.
+    ''' </summary>
+    Friend Sub StopMonitor(ByVal main As Form1, ByVal box As FritzBoxPeer)
+        box.Dispose()
+        WaitFor(Function() main.lblConnected.Text = "nicht verbunden")
+    End Sub
 
     ''' <summary>A call-monitor line as the FritzBox sends it, stamped with the current time.</summary>
     Friend Function FbLine(ByVal rest As String) As String
