@@ -66,10 +66,11 @@ static int is_section(const Line *l, const char *section)
 /* The key of a key=value line, copied into key; 0 for other lines. */
 static int key_of(const Line *l, char *key, size_t size)
 {
-    const char *eq;
+    const char *eq, *trimmed;
     if (!l->text || l->is_section || l->text[0] == ';' || !(eq = strchr(l->text, '='))) return 0;
     snprintf(key, size, "%.*s", (int)(eq - l->text), l->text);
-    strcpy(key, trim(key));
+    trimmed = trim(key);
+    memmove(key, trimmed, strlen(trimmed) + 1);
     return 1;
 }
 
