@@ -11,6 +11,7 @@ Public Class Form1
     Private IP As String
     Private Port As Integer = 1012
     Private ReaderThread As System.Threading.Thread
+    Private ConnectThread As System.Threading.Thread
     ''' <summary>
     ''' The number of popups stacked so far; each new popup is raised by one slot.
     ''' </summary>
@@ -109,11 +110,13 @@ Public Class Form1
 
     ''' <summary>
     ''' Runs off the UI thread. Connect failures are swallowed, which leaves Client unconnected so
-    ''' that tmrConnected retries.
+    ''' that tmrConnected retries; the client of the attempt before is closed once the new one
+    ''' stands in its place.
     ''' </summary>
     Private Sub ConnectToFB_Thread()
+        Dim OldClient As TcpClient = Client
         Client = New TcpClient
-        IP = TextBox1.Text
+        If OldClient IsNot Nothing Then OldClient.Close()
         Try
             Client.Connect(ResolveDNS(IP), Port)
         Catch ex As Exception
@@ -123,8 +126,10 @@ Public Class Form1
                 stream = Client.GetStream
                 streamW = New StreamWriter(stream)
                 streamR = New StreamReader(stream)
-                NotifyIcon1.Icon = Icon.FromHandle(CType(ImageList1.Images.Item(4), System.Drawing.Bitmap).GetHicon)
-                NotifyIcon1.Text = "Fritzbox Anrufmonitor - verbunden"
+                Me.Invoke(New MethodInvoker(Sub()
+                                                NotifyIcon1.Icon = Icon.FromHandle(CType(ImageList1.Images.Item(4), System.Drawing.Bitmap).GetHicon)
+                                                NotifyIcon1.Text = "Fritzbox Anrufmonitor - verbunden"
+                                            End Sub))
                 ReaderThread = New System.Threading.Thread(AddressOf Me.ReadMessagesFormFritzBox)
                 ' A background thread does not keep the process alive after the form closes.
                 ReaderThread.IsBackground = True
@@ -135,10 +140,13 @@ Public Class Form1
 
     Private Sub ConnectToFB()
         ' Connecting on a separate thread keeps DNS lookup and the TCP connect from blocking the
-        ' UI.
-        Dim myThread As New System.Threading.Thread(AddressOf Me.ConnectToFB_Thread)
-        myThread.IsBackground = True
-        myThread.Start()
+        ' UI. The host is read here, on the UI thread, and an attempt still running is not joined by
+        ' another.
+        If ConnectThread IsNot Nothing AndAlso ConnectThread.IsAlive Then Exit Sub
+        IP = TextBox1.Text
+        ConnectThread = New System.Threading.Thread(AddressOf Me.ConnectToFB_Thread)
+        ConnectThread.IsBackground = True
+        ConnectThread.Start()
     End Sub
 
     Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
@@ -166,12 +174,16 @@ Public Class Form1
 
     ''' <summary>
     ''' Blocks on ReadLine in the background thread; each line is handed to the UI thread through
-    ''' SafeAddToLV.
+    ''' SafeAddToLV. A connection that the router resets ends like a closed one, with Nothing.
     ''' </summary>
     Private Sub ReadMessagesFormFritzBox()
-        Do
-            SafeAddToLV(streamR.ReadLine)
-        Loop
+        Try
+            Do
+                SafeAddToLV(streamR.ReadLine)
+            Loop
+        Catch ex As IOException When TypeOf ex.InnerException Is SocketException
+            SafeAddToLV(Nothing)
+        End Try
     End Sub
 
     Private Delegate Sub myTMRDelegate()
@@ -223,7 +235,11 @@ Public Class Form1
             Dim d As New myDelegate(AddressOf SafeAddToLV)
             Try
                 ListView1.Invoke(d, New Object() {MSG})
+            Catch ex As Exception When MSG IsNot Nothing
+                ' A line that cannot be handled is reported, and the connection stays.
+                MsgBox("Fehler bei der Verarbeitung der Meldung """ & MSG & """:" & vbNewLine & ex.GetBaseException.Message, MsgBoxStyle.Exclamation)
             Catch ex As Exception
+                ' Nothing is the end of the connection.
                 NotifyIcon1.Icon = Icon.FromHandle(CType(ImageList1.Images.Item(5), System.Drawing.Bitmap).GetHicon)
                 NotifyIcon1.Text = "Fritzbox Anrufmonitor - nicht verbunden"
                 Client.Close()
@@ -364,7 +380,8 @@ Public Class Form1
 
         Const query As Boolean = True
         ' query is the constant True, so the first case matches a disconnected client and the
-        ' second a connected one. While disconnected, every tick starts another connect thread.
+        ' second a connected one. While disconnected, every tick starts a connect attempt unless
+        ' one is still running.
         Select Case Client.Connected
             Case query <> True
                 tmrConnected.Interval = 1000

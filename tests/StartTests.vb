@@ -18,6 +18,30 @@ Public Class StartTests
                        Using box As New FritzBoxPeer
                            box.Accept()
                            WaitFor(Function() main.lblConnected.Text = "verbunden")
+                           box.Reset()
+                           WaitFor(Function() main.lblConnected.Text = "nicht verbunden")
+                           Assert.Equal("Fritzbox Anrufmonitor - nicht verbunden", main.NotifyIcon1.Text)
+                           box.Accept()
+                           WaitFor(Function() main.lblConnected.Text = "verbunden")
+                           StopMonitor(main, box)
+                       End Using
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Start_TriesOneConnectAtATime_WhileTheFritzBoxIsSlowToAnswer()
+        NewSettings("[Einstellungen]", "FbIP=127.0.0.1")
+        OnUiThread(Sub()
+                       ' The backlog is full, so the monitor's connect waits through several ticks.
+                       Using box As New FritzBoxPeer(1), first As New TcpClient("127.0.0.1", 1012), second As New TcpClient("127.0.0.1", 1012)
+                           Dim main As Form1 = StartMonitor()
+                           Dim until As Date = Date.Now.AddSeconds(2.5)
+                           WaitFor(Function() Date.Now > until)
+                           box.Accept() : box.Accept() : box.Accept()
+                           WaitFor(Function() main.lblConnected.Text = "verbunden")
+                           until = Date.Now.AddSeconds(3)
+                           WaitFor(Function() Date.Now > until)
+                           Assert.False(box.Pending, "Mehr als ein Verbindungsversuch")
                            StopMonitor(main, box)
                        End Using
                    End Sub)

@@ -80,9 +80,16 @@ Friend Class FritzBoxPeer
     Private ReadOnly Listener As New TcpListener(IPAddress.Loopback, 1012)
     Private Client As TcpClient
 
-    Public Sub New()
-        Listener.Start()
+    ''' <summary>With a small backlog, connections past it wait until the earlier ones are taken.</summary>
+    Public Sub New(Optional ByVal backlog As Integer = Integer.MaxValue)
+        Listener.Start(backlog)
     End Sub
+
+    Public ReadOnly Property Pending As Boolean
+        Get
+            Return Listener.Pending()
+        End Get
+    End Property
 
     Public Sub Accept()
         WaitFor(Function() Listener.Pending())
@@ -94,6 +101,12 @@ Friend Class FritzBoxPeer
             Dim bytes() As Byte = Text.Encoding.UTF8.GetBytes(FbLine(line) & vbCrLf)
             Client.GetStream().Write(bytes, 0, bytes.Length)
         Next
+    End Sub
+
+    ''' <summary>Resets the connection, as a router does that restarts.</summary>
+    Public Sub Reset()
+        Client.Client.LingerState = New LingerOption(True, 0)
+        Client.Client.Close()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
