@@ -299,8 +299,11 @@ Public Class Form1
                                     lvitem.SubItems.Add(arr(4)) 'Caller
                                     lvitem.SubItems.Add("") 'Receiver
                             End Select
+                            Exit For
                         End If
                     Next
+                    ' Without such a popup both columns stay empty.
+                    If lvitem.SubItems.Count = 4 Then lvitem.SubItems.AddRange(New String() {"", ""})
                     lvitem.SubItems.Add("") 'ConType
                     lvitem.SubItems.Add(arr(3)) 'state
                 Case "DISCONNECT"
@@ -332,13 +335,15 @@ Public Class Form1
                     ListOfGroups.Add(myGroup)
                     lvitem.Group = myGroup
                 Case "CONNECT", "DISCONNECT"
+                    ' An event of a call without an open group (begun before the start) stays
+                    ' without a group.
                     myGroup = Nothing
-                    For Each myGroup In ListOfGroups
-                        If myGroup.Tag.ToString = arr(2) Then Exit For
+                    For Each oGroup As ListViewGroup In ListOfGroups
+                        If oGroup.Tag.ToString = arr(2) Then myGroup = oGroup : Exit For
                     Next
                     ' arr(3) is the duration in seconds. For example, 125 appends " - Dauer: 2
                     ' Minuten 5 Sekunden". A duration of 0 leaves the header unchanged.
-                    If arr(1) = "DISCONNECT" AndAlso CLng(arr(3)) > 0 Then myGroup.Header = myGroup.Header + " - Dauer: " + (CLng(arr(3)) \ 60).ToString + " Minuten " + (CDbl(arr(3)) Mod 60).ToString + " Sekunden"
+                    If arr(1) = "DISCONNECT" AndAlso CLng(arr(3)) > 0 AndAlso myGroup IsNot Nothing Then myGroup.Header = myGroup.Header + " - Dauer: " + (CLng(arr(3)) \ 60).ToString + " Minuten " + (CDbl(arr(3)) Mod 60).ToString + " Sekunden"
                     lvitem.Group = myGroup
             End Select
             ListView1.Items.Add(lvitem)

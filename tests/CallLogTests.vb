@@ -10,8 +10,10 @@ Public Class CallLogTests
                            Dim main As Form1 = StartMonitor()
                            box.Accept()
                            box.Send("RING;0;1234567;555;SIP0;", "CONNECT;0;1;1234567;", "DISCONNECT;0;125;",
-                                    "CALL;1;2;555;0309999;SIP0;", "DISCONNECT;1;0;")
-                           WaitFor(Function() main.ListView1.Items.Count = 5)
+                                    "CALL;1;2;555;0309999;SIP0;", "DISCONNECT;1;0;", "DISCONNECT;7;30;")
+                           WaitFor(Function() main.ListView1.Items.Count = 6)
+                           ' The end of a call begun before the start joins no other call.
+                           Assert.Null(main.ListView1.Items(5).Group)
                            Assert.Equal(2, main.ListView1.Groups.Count)
                            Dim incoming As ListViewGroup = main.ListView1.Groups(0)
                            Assert.Matches("^Eingehender Anruf \(\d\d:\d\d:\d\d Uhr\) - Dauer: 2 Minuten 5 Sekunden$", incoming.Header)
@@ -20,7 +22,7 @@ Public Class CallLogTests
                            Assert.Matches("^Ausgehender Anruf \(\d\d:\d\d:\d\d Uhr\)$", main.ListView1.Groups(1).Header)
                            Assert.Equal({"CALL", "1", "555", "0309999", "SIP0", "2"},
                                         Enumerable.Range(0, 8).Except({1, 2}).Select(Function(i) main.ListView1.Items(3).SubItems(i).Text))
-                           Assert.Equal("Telefonereignisse (5):", main.GroupBox2.Text)
+                           Assert.Equal("Telefonereignisse (6):", main.GroupBox2.Text)
                            Assert.Empty(main.ListOfForms)
                            StopMonitor(main, box)
                        End Using
