@@ -32,33 +32,31 @@ Public Class Form2
     Private Delegate Sub myDelegate()
 
     Private Sub FillUpDetails()
-        ' Called from the lookup thread, the whole body is re-run on the UI thread via Invoke. Any
-        ' exception from Invoke is swallowed.
-        If lblDetails.InvokeRequired Then
-            Dim d As New myDelegate(AddressOf FillUpDetails)
-            Try : lblDetails.Invoke(d) : Catch : End Try
-        Else
-            Dim ThisCallInfo As CallInfo = CType(Me.Tag, CallInfo)
-            Dim CallEntry As String
-            Select Case ThisCallInfo.Type
-                Case "RING"
-                    ' "-1" marks a number with no saved entry. Saved entries store line breaks as
-                    ' the literal text "vbcrlf".
-                    CallEntry = IniFunctions.ReadString(EinstellungenIni, "Entries", ThisCallInfo.Caller, "-1")
-                    If CallEntry <> "-1" Then
-                        lblDetails.Text = CallEntry.Replace("vbcrlf", vbCrLf)
-                    Else
-                        lblDetails.Text = LookUp(ThisCallInfo.Caller)
-                    End If
-                Case "CALL"
-                    CallEntry = IniFunctions.ReadString(EinstellungenIni, "Entries", ThisCallInfo.Receiver, "-1")
-                    If CallEntry <> "-1" Then
-                        lblDetails.Text = CallEntry.Replace("vbcrlf", vbCrLf)
-                    Else
-                        lblDetails.Text = LookUp(ThisCallInfo.Receiver)
-                    End If
-            End Select
-        End If
+        ' Runs on the lookup thread, so the reverse search does not hold the UI; only the details
+        ' found are handed to the UI thread via Invoke. Any exception from Invoke is swallowed.
+        Dim Details As String = String.Empty
+        Dim ThisCallInfo As CallInfo = CType(Me.Tag, CallInfo)
+        Dim CallEntry As String
+        Select Case ThisCallInfo.Type
+            Case "RING"
+                ' "-1" marks a number with no saved entry. Saved entries store line breaks as
+                ' the literal text "vbcrlf".
+                CallEntry = IniFunctions.ReadString(EinstellungenIni, "Entries", ThisCallInfo.Caller, "-1")
+                If CallEntry <> "-1" Then
+                    Details = CallEntry.Replace("vbcrlf", vbCrLf)
+                Else
+                    Details = LookUp(ThisCallInfo.Caller)
+                End If
+            Case "CALL"
+                CallEntry = IniFunctions.ReadString(EinstellungenIni, "Entries", ThisCallInfo.Receiver, "-1")
+                If CallEntry <> "-1" Then
+                    Details = CallEntry.Replace("vbcrlf", vbCrLf)
+                Else
+                    Details = LookUp(ThisCallInfo.Receiver)
+                End If
+        End Select
+        Dim d As New myDelegate(Sub() lblDetails.Text = Details)
+        Try : lblDetails.Invoke(d) : Catch : End Try
     End Sub
 
     Friend Sub RefreshIcons(Optional ByVal newState As String = "")
