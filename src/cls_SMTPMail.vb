@@ -16,6 +16,8 @@ Public Class cls_SMTPMail
         ' Set before Credentials, since changing this flag replaces the credentials.
         oSMTP.UseDefaultCredentials = False
         oSMTP.DeliveryMethod = SmtpDeliveryMethod.Network
+        ' STARTTLS, so that the login and the mail do not cross the network in plain text.
+        oSMTP.EnableSsl = True
         oSMTP.Credentials = New System.Net.NetworkCredential(UserName, Password)
     End Sub
 

@@ -69,6 +69,8 @@ Public Class RuleTests
         sink.Start()
         Dim receiver As New Threading.Thread(Sub() mail = ReceiveMail(sink))
         receiver.Start()
+        ' The sink's own certificate is trusted, as a user trusts the one of the own mail server.
+        ServicePointManager.ServerCertificateValidationCallback = Function(s, certificate, chain, errors) certificate.GetCertHashString() = SinkCertificate.GetCertHashString()
         Try
             OnUiThread(Sub()
                            Dim main As Form1 = My.MyProject.Forms.Form1
@@ -77,23 +79,41 @@ Public Class RuleTests
             Assert.True(receiver.Join(10000))
         Finally
             sink.Stop()
+            ServicePointManager.ServerCertificateValidationCallback = Nothing
         End Try
+        Assert.True(mail IsNot Nothing, "Die Mail kam unverschlüsselt")
         Assert.Contains("From: monitor@example.org", mail)
         Assert.Contains("To: chef@example.org", mail)
         Dim body As String = Text.Encoding.UTF8.GetString(Convert.FromBase64String(mail.Substring(mail.IndexOf(vbCrLf & vbCrLf) + 4).Replace(vbCrLf, "")))
         Assert.Contains("Von: 0301234567" & vbCrLf & "An: 555" & vbCrLf & "Ereignis: Klingelt an", body)
     End Sub
 
-    ''' <summary>An SMTP sink for one mail: returns the message as it was sent.</summary>
+    Private Shared ReadOnly SinkCertificate As New System.Security.Cryptography.X509Certificates.X509Certificate2(
+        Path.Combine(Path.GetDirectoryName(GetType(RuleTests).Assembly.Location), "smtp-sink.pfx"), "")
+
+    ''' <summary>
+    ''' An SMTP sink for one mail that offers STARTTLS: returns the message as it was sent, or
+    ''' Nothing when it came unencrypted.
+    ''' </summary>
     Private Shared Function ReceiveMail(ByVal sink As TcpListener) As String
         Using client As TcpClient = sink.AcceptTcpClient()
             Dim reader As New StreamReader(client.GetStream())
             Dim writer As New StreamWriter(client.GetStream()) With {.AutoFlush = True, .NewLine = vbCrLf}
             Dim message As New Text.StringBuilder
+            Dim secure As System.Net.Security.SslStream = Nothing
             writer.WriteLine("220 sink")
             Do
                 Dim command As String = reader.ReadLine()
                 If command Is Nothing OrElse command.StartsWith("QUIT") Then Exit Do
+                If command.StartsWith("EHLO") Then writer.WriteLine("250-sink")
+                If command.StartsWith("STARTTLS") Then
+                    writer.WriteLine("220 go on")
+                    secure = New System.Net.Security.SslStream(client.GetStream())
+                    secure.AuthenticateAsServer(SinkCertificate)
+                    reader = New StreamReader(secure)
+                    writer = New StreamWriter(secure) With {.AutoFlush = True, .NewLine = vbCrLf}
+                    Continue Do
+                End If
                 If command.StartsWith("DATA") Then
                     writer.WriteLine("354 go on")
                     Dim line As String = reader.ReadLine()
@@ -102,10 +122,10 @@ Public Class RuleTests
                         line = reader.ReadLine()
                     Loop
                 End If
-                writer.WriteLine("250 ok")
+                writer.WriteLine(If(command.StartsWith("EHLO"), "250 STARTTLS", "250 ok"))
             Loop
             writer.WriteLine("221 bye")
-            Return message.ToString()
+            Return If(secure Is Nothing, Nothing, message.ToString())
         End Using
     End Function
 
