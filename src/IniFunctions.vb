@@ -120,10 +120,11 @@ Module IniFunctions
                                           MAX_ENTRY, _
                                          Filename)
 
-            strSectionNames = System.Text.Encoding.ASCII.GetString(abytReturnedBuffer)
+            ' The names come in the ANSI code page, the one of the A functions.
+            strSectionNames = System.Text.Encoding.Default.GetString(abytReturnedBuffer)
             ' Names arrive separated by nulls, and the zero padding is trimmed before splitting. A
-            ' file with no sections gives a list with one empty string.
-            astrSectionNames = strSectionNames.Trim(ControlChars.NullChar).Split(ControlChars.NullChar)
+            ' file with no sections gives an empty list.
+            astrSectionNames = strSectionNames.Trim(ControlChars.NullChar).Split(New Char() {ControlChars.NullChar}, StringSplitOptions.RemoveEmptyEntries)
 
             Return New ArrayList(astrSectionNames)
         Catch
@@ -208,6 +209,8 @@ Module IniFunctions
 
         Loop 'until finished
 
+        ' Zeros from the start: an empty or missing section, which has no names.
+        If pos = 3 Then Return New ArrayList
         ' At this point pos is the fourth zero of the run. Keeping bytes 0 to pos-3 keeps the null
         ' after the last name, so that name is emitted too. Example: "ab\0cd\0" followed by zeros
         ' puts pos at 8, keeps 6 bytes, and yields "ab" and "cd".
@@ -216,8 +219,8 @@ Module IniFunctions
         Buffer.BlockCopy(readBuffer, 0, workBuf, 0, workBuf.Length)
 
         Dim myArray As New System.Collections.Generic.List(Of String)
-        Dim encoder As New System.Text.ASCIIEncoding
-        ' Bytes above 127 do not decode to their original characters.
+        ' The names come in the ANSI code page, the one of the A functions.
+        Dim encoder As System.Text.Encoding = System.Text.Encoding.Default
         Dim uTF8Decode As System.Text.Decoder = encoder.GetDecoder
 
         firstRead = 0
@@ -225,13 +228,11 @@ Module IniFunctions
         'keys in a section or the section names available.
         For xr = 0 To workBuf.Length - 1
             If workBuf(xr) = 0 Then
-                ' The array is sized to the exact name length. An empty list still yields one ""
-                ' entry.
+                ' The array is sized to the name's length in bytes; characters of several bytes
+                ' fill only its front.
                 ReDim convbuf((xr - firstRead) - 1)
 
-                uTF8Decode.GetChars(workBuf, firstRead, (xr - firstRead), convbuf, 0)
-
-                myArray.Add(New String(convbuf))
+                myArray.Add(New String(convbuf, 0, uTF8Decode.GetChars(workBuf, firstRead, (xr - firstRead), convbuf, 0)))
 
                 'We reset the firstpos to be at the next value
                 firstRead = xr + 1

@@ -7,11 +7,15 @@ Module mod_Autostart
         ' empty value counts as absent.
         ' CreateSubKey opens the key that Windows always has, and makes it where it is missing.
         regkey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
-        If regkey.GetValue(name) IsNot Nothing AndAlso regkey.GetValue(name).ToString <> "" Then
-            Return True
-        Else
-            Return False
-        End If
+        Try
+            If regkey.GetValue(name) IsNot Nothing AndAlso regkey.GetValue(name).ToString <> "" Then
+                Return True
+            Else
+                Return False
+            End If
+        Finally
+            regkey.Close()
+        End Try
     End Function
 
     Friend Sub AddCurrentKey(ByVal name As String, ByVal path As String)

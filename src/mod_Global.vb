@@ -76,10 +76,11 @@ Module mod_Global
 
     'Hier wird die WebCounter-Adresse aufgerufen
     Friend Sub MakeWebCounterHit()
-        ' All errors are swallowed, and the response is never read.
+        ' All errors are swallowed, and the response is closed unread.
         Try
             Dim request As HttpWebRequest = CType(WebRequest.Create("http://webcounter.goweb.de/COUNTER_ID"), HttpWebRequest)
             Dim response As HttpWebResponse = CType(request.GetResponse(), HttpWebResponse)
+            response.Close()
         Catch
         End Try
     End Sub
@@ -183,8 +184,9 @@ Module mod_Global
 
         Try
 
-            'Zuerst loeschen wir alle Eintraege in der ListView, wenn welche vorhanden sind
+            'Zuerst loeschen wir alle Eintraege und Gruppen in der ListView, wenn welche vorhanden sind
             LV.Items.Clear()
+            LV.Groups.Clear()
 
             'LV als Work-In-Progress markieren und die automatische Aktualisierung sperren
             LV.BeginUpdate()
