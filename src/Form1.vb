@@ -383,18 +383,15 @@ Public Class Form1
 
     Private Sub tmrConnected_Tick(sender As Object, e As EventArgs) Handles tmrConnected.Tick
 
-        Const query As Boolean = True
-        ' query is the constant True, so the first case matches a disconnected client and the
-        ' second a connected one. While disconnected, every tick starts a connect attempt unless
-        ' one is still running.
+        ' While disconnected, every tick starts a connect attempt unless one is still running.
         Select Case Client.Connected
-            Case query <> True
+            Case False
                 tmrConnected.Interval = 1000
                 lblConnected.Text = "nicht verbunden"
                 pbConnected.Image = ImageList2.Images.Item(0)
                 ' Wiederverbinden
                 ConnectToFB()
-            Case query = True
+            Case True
                 tmrConnected.Interval = 1000
                 lblConnected.Text = "verbunden"
                 pbConnected.Image = ImageList2.Images.Item(1)
