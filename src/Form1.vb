@@ -570,11 +570,11 @@ Public Class Form1
                                             Dim MailText As String = "Diese Email wurde Ihnen aufgrund einer Telefonregel gesandt." & vbNewLine & vbNewLine & "Details:" & vbNewLine & "--> " & Now().ToString & " Uhr" & vbNewLine & (IIf(myCallInfo.Type = "CALL", "Ausgehender Anruf", "Eingehender Anruf")).ToString & vbNewLine & "Von: " & Caller & vbNewLine & "An: " & Receiver & vbNewLine & "Ereignis: " & Action & EMAIL_RECIP
                                             SMTPTest.SendEmail(UserName, arr(8), "Fritzbox Anrufmonitor - Telefonereignis", MailText)
                                         Case "PC Herunterfahren"
-                                            DoExitWindows(1)
+                                            DoExitWindows(EWX_SHUTDOWN)
                                         Case "PC Neustarten"
-                                            DoExitWindows(6)
+                                            DoExitWindows(EWX_REBOOT Or EWX_FORCE)
                                         Case "Benutzer Ausloggen"
-                                            DoExitWindows(0)
+                                            DoExitWindows(EWX_LOGOFF)
                                         ' Any action text other than the three fixed ones is
                                         ' started as a program, with arr(6) as its arguments;
                                         ' arr(7) must parse with CBool, and "runas" requests

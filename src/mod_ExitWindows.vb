@@ -80,8 +80,7 @@ Module mod_ExitWindows
         Dim tp As Luid
         tp.Count = 1
         tp.v = 0
-        ' 2 is SE_PRIVILEGE_ENABLED.
-        tp.Attr = 2
+        tp.Attr = SE_PRIVILEGE_ENABLED
         ' bekomme die LUID für wird das Herunterfahren erlaubt.
         LookupPrivilegeValue(Nothing, SE_SHUTDOWN_NAME, tp.v)
         ' jetzt bekommen wir das Privilegierte
