@@ -247,7 +247,7 @@ Public Class Form1
             End Try
         Else
             Dim arr As String() = MSG.Split(";"c)
-            Dim arr2 As String() = arr(0).Split(" "c)
+            Dim arrDateTime As String() = arr(0).Split(" "c)
             Dim lvitem As ListViewItem
             Dim myGroup As ListViewGroup
             Dim i As Integer
@@ -268,8 +268,8 @@ Public Class Form1
             ' matching Adapter, Anrufer, Empfänger, ConnType and State. Field positions differ per
             ' event type.
             lvitem = New ListViewItem(arr(1), i)
-            lvitem.SubItems.Add(arr2(0))
-            lvitem.SubItems.Add(arr2(1))
+            lvitem.SubItems.Add(arrDateTime(0))
+            lvitem.SubItems.Add(arrDateTime(1))
             Select Case arr(1)
                 Case "RING"
                     lvitem.SubItems.Add(arr(2)) 'ConnectionID
@@ -329,7 +329,7 @@ Public Class Form1
                         Next
                     End If
                     myGroup = New ListViewGroup(IIf(arr(1) = "RING", "Eingehender", "Ausgehender").ToString + " Anruf" + " (" +
-                                               arr2(1) + " Uhr)", HorizontalAlignment.Left)
+                                               arrDateTime(1) + " Uhr)", HorizontalAlignment.Left)
                     myGroup.Tag = arr(2)
                     ListView1.Groups.Add(myGroup)
                     ListOfGroups.Add(myGroup)
@@ -511,9 +511,9 @@ Public Class Form1
     Friend Sub CheckResolveRules(myCallInfo As CallInfo, ConDisConnect As String)
         Dim NowValue As String
         Dim arr() As String
-        Dim Rule As Boolean
-        Dim RuleCW As Boolean
-        Dim ee As Char() = {"*"c}
+        Dim OnConnectFits As Boolean
+        Dim OnDisconnectFits As Boolean
+        Dim Wildcard As Char() = {"*"c}
         For Each NowValue In arrValues
             ' An empty entry ends the whole evaluation, so no rule after it is ever checked.
             If NowValue = String.Empty Then
@@ -524,28 +524,28 @@ Public Class Form1
                 ' With an empty ConDisConnect a rule fires only if both flags are "False". On
                 ' CONNECT, arr(1) = "True" is enough, and on DISCONNECT, arr(2) = "True" is
                 ' enough; the two Ifs below set the other flag for those cases.
-                Rule = CBool(IIf((ConDisConnect = "CONNECT" AndAlso arr(1) = "True") Or (ConDisConnect = String.Empty AndAlso arr(1) = "False"), True, False))
-                RuleCW = CBool(IIf((ConDisConnect = "DISCONNECT" AndAlso arr(2) = "True") Or (ConDisConnect = String.Empty AndAlso arr(2) = "False"), True, False))
-                If ConDisConnect = "DISCONNECT" AndAlso RuleCW Then
-                    Rule = True
+                OnConnectFits = CBool(IIf((ConDisConnect = "CONNECT" AndAlso arr(1) = "True") Or (ConDisConnect = String.Empty AndAlso arr(1) = "False"), True, False))
+                OnDisconnectFits = CBool(IIf((ConDisConnect = "DISCONNECT" AndAlso arr(2) = "True") Or (ConDisConnect = String.Empty AndAlso arr(2) = "False"), True, False))
+                If ConDisConnect = "DISCONNECT" AndAlso OnDisconnectFits Then
+                    OnConnectFits = True
                 End If
-                If ConDisConnect = "CONNECT" AndAlso Rule Then
-                    RuleCW = True
+                If ConDisConnect = "CONNECT" AndAlso OnConnectFits Then
+                    OnDisconnectFits = True
                 End If
                 If myCallInfo.Type = arr(0).ToUpper() Then
-                    If Rule Then
-                        If RuleCW Then
+                    If OnConnectFits Then
+                        If OnDisconnectFits Then
                             ' Trim removes '*' from both ends, so "*" becomes "" and matches every
                             ' number, and "030*" matches numbers starting with 030.
-                            If myCallInfo.Caller.StartsWith(arr(3).Trim(ee)) AndAlso myCallInfo.Receiver.StartsWith(arr(4).Trim(ee)) Then
+                            If myCallInfo.Caller.StartsWith(arr(3).Trim(Wildcard)) AndAlso myCallInfo.Receiver.StartsWith(arr(4).Trim(Wildcard)) Then
                                 ' Regel trifft zu
                                 Try
                                     Select Case arr(5) 'Aktion ausfhren
                                         Case "Email versenden"
-                                            Const EMAIL_RECIP As String = vbNewLine & vbNewLine & "Mit freundlichen Grüßen," & vbNewLine & vbNewLine & "Fritzbox Anrufmonitor"
+                                            Const EMAIL_SIGNATURE As String = vbNewLine & vbNewLine & "Mit freundlichen Grüßen," & vbNewLine & vbNewLine & "Fritzbox Anrufmonitor"
                                             ' The stored password is kept encrypted and is
-                                            ' decrypted with ppp and iv only when a mail is sent.
-                                            Dim SMTPTest As New cls_SMTPMail(SMTPServer, UserName, cls_AESWrapper.Decrypt(Password, ppp, iv))
+                                            ' decrypted with Passphrase and iv only when a mail is sent.
+                                            Dim SMTPMail As New cls_SMTPMail(SMTPServer, UserName, cls_AESWrapper.Decrypt(Password, Passphrase, iv))
                                             Dim Action As String = String.Empty
                                             Dim Caller As String = String.Empty
                                             Dim Receiver As String = String.Empty
@@ -567,8 +567,8 @@ Public Class Form1
                                                 Case "DISCONNECT"
                                                     Action = "Gespräch wurde beendet"
                                             End Select
-                                            Dim MailText As String = "Diese Email wurde Ihnen aufgrund einer Telefonregel gesandt." & vbNewLine & vbNewLine & "Details:" & vbNewLine & "--> " & Now().ToString & " Uhr" & vbNewLine & (IIf(myCallInfo.Type = "CALL", "Ausgehender Anruf", "Eingehender Anruf")).ToString & vbNewLine & "Von: " & Caller & vbNewLine & "An: " & Receiver & vbNewLine & "Ereignis: " & Action & EMAIL_RECIP
-                                            SMTPTest.SendEmail(UserName, arr(8), "Fritzbox Anrufmonitor - Telefonereignis", MailText)
+                                            Dim MailText As String = "Diese Email wurde Ihnen aufgrund einer Telefonregel gesandt." & vbNewLine & vbNewLine & "Details:" & vbNewLine & "--> " & Now().ToString & " Uhr" & vbNewLine & (IIf(myCallInfo.Type = "CALL", "Ausgehender Anruf", "Eingehender Anruf")).ToString & vbNewLine & "Von: " & Caller & vbNewLine & "An: " & Receiver & vbNewLine & "Ereignis: " & Action & EMAIL_SIGNATURE
+                                            SMTPMail.SendEmail(UserName, arr(8), "Fritzbox Anrufmonitor - Telefonereignis", MailText)
                                         Case "PC Herunterfahren"
                                             DoExitWindows(EWX_SHUTDOWN)
                                         Case "PC Neustarten"

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The settings of section [Einstellungen] that Form1_Load reads into mod_Global. The password is
-''' stored only encrypted with ppp and iv, as CheckResolveRules decrypts it.
+''' stored only encrypted with Passphrase and iv, as CheckResolveRules decrypts it.
 ''' </summary>
 Public Class Form5
 
@@ -9,7 +9,7 @@ Public Class Form5
         TextBox1.Text = Ortsvorwahl
         TextBox2.Text = SMTPServer
         TextBox3.Text = UserName
-        If Password <> String.Empty Then TextBox4.Text = cls_AESWrapper.Decrypt(Password, ppp, iv)
+        If Password <> String.Empty Then TextBox4.Text = cls_AESWrapper.Decrypt(Password, Passphrase, iv)
         CheckBox1.Checked = bPopups
         CheckBox2.Checked = bAutoSave
     End Sub
@@ -23,7 +23,7 @@ Public Class Form5
         Ortsvorwahl = TextBox1.Text
         SMTPServer = TextBox2.Text
         UserName = TextBox3.Text
-        Password = cls_AESWrapper.Encrypt(TextBox4.Text, ppp, iv)
+        Password = cls_AESWrapper.Encrypt(TextBox4.Text, Passphrase, iv)
         bPopups = CheckBox1.Checked
         bAutoSave = CheckBox2.Checked
         IniFunctions.WriteString(EinstellungenIni, "Einstellungen", "Ortsvorwahl", Ortsvorwahl)

@@ -12,7 +12,7 @@ Module mod_ExitWindows
         '  LONG HighPart;
         '} LUID, *PLUID; 
         Public Count As Integer
-        Public v As Long
+        Public PrivilegeLuid As Long
         Public Attr As Integer
         ' typedef struct _LUID_AND_ATTRIBUTES {
         '  LUID Luid;
@@ -79,10 +79,10 @@ Module mod_ExitWindows
         OpenProcessToken(hproc, TOKEN_ADJUST_PRIVILEGES Or TOKEN_QUERY, htok)
         Dim tp As Luid
         tp.Count = 1
-        tp.v = 0
+        tp.PrivilegeLuid = 0
         tp.Attr = SE_PRIVILEGE_ENABLED
         ' bekomme die LUID für wird das Herunterfahren erlaubt.
-        LookupPrivilegeValue(Nothing, SE_SHUTDOWN_NAME, tp.v)
+        LookupPrivilegeValue(Nothing, SE_SHUTDOWN_NAME, tp.PrivilegeLuid)
         ' jetzt bekommen wir das Privilegierte
         ' passt die Jeweilie Zugriffstoken zueinander,
         ' und auch den Prozess .

@@ -19,7 +19,7 @@ Module mod_Global
     Friend EinstellungenIni As String = Path.Combine(Application.StartupPath, "Einstellungen.ini")
     Friend XMLFile As String = Path.Combine(Application.StartupPath, "AutoSave.xml")
     Friend arrValues As ArrayList
-    Friend ppp As String = "FritzBox:8080""" 'Das isn Fehler in der originalen Software, stört aber nicht ;-)
+    Friend Passphrase As String = "FritzBox:8080""" 'Das isn Fehler in der originalen Software, stört aber nicht ;-)
     Friend iv As String = "wqQoHEtahkuaKNaicBQTRg=="
 #Region " Hier beginnen die Functions "
     Friend Function IsValidIPv4(ByVal s As String) As Boolean

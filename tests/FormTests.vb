@@ -42,7 +42,7 @@ Public Class FormTests
                    End Sub)
         Dim stored As String = IniFunctions.ReadString(EinstellungenIni, "Einstellungen", "Password", "")
         Assert.NotEqual("geheim", stored)
-        Assert.Equal("geheim", cls_AESWrapper.Decrypt(stored, ppp, iv))
+        Assert.Equal("geheim", cls_AESWrapper.Decrypt(stored, Passphrase, iv))
         Assert.Equal("0", IniFunctions.ReadString(EinstellungenIni, "Einstellungen", "Popups", ""))
         Assert.Equal("1", IniFunctions.ReadString(EinstellungenIni, "Einstellungen", "AutoSave", ""))
         Assert.Equal("127.0.0.1", IniFunctions.ReadString(EinstellungenIni, "Einstellungen", "SMTPServer", ""))

@@ -62,7 +62,7 @@ Public Class RuleTests
         NewSettings("[Einstellungen]")
         SMTPServer = "127.0.0.1"
         UserName = "monitor@example.org"
-        Password = cls_AESWrapper.Encrypt("geheim", ppp, iv)
+        Password = cls_AESWrapper.Encrypt("geheim", Passphrase, iv)
         arrValues = New ArrayList From {"RING;False;False;030*;*;Email versenden;;False;chef@example.org"}
         Dim mail As String = Nothing
         Dim sink As New TcpListener(IPAddress.Loopback, 25)
