@@ -356,12 +356,10 @@ Public Class Form1
     End Sub
 
     Private Sub StartUpdateCecker()
-        Dim arg As String = ""
-        Dim intReturn As Integer
         Try
             ' With Wait set to True, Form1_Load blocks for up to 5000 ms while the hidden updater
             ' runs.
-            intReturn = Shell(IO.Path.Combine(Application.StartupPath, "Auto-Update.exe" + arg), AppWinStyle.Hide, True, 5000)
+            Shell(IO.Path.Combine(Application.StartupPath, "Auto-Update.exe"), AppWinStyle.Hide, True, 5000)
         Catch ex As Exception
 
         End Try
@@ -475,12 +473,11 @@ Public Class Form1
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Dim StartInfo As ProcessStartInfo
-        Dim myProcess As Process
         Try
             StartInfo = New ProcessStartInfo(IO.Path.Combine(Application.StartupPath, "Auto-Update.exe"))
             StartInfo.UseShellExecute = True
             StartInfo.Verb = "runas"
-            myProcess = Process.Start(StartInfo)
+            Process.Start(StartInfo)
         Catch ex As Exception
             MsgBox("Die Überprüfung auf Updates ist fehlgeschlagen." & ControlChars.CrLf & ControlChars.CrLf & "Details:" & vbNewLine & ex.Message, MsgBoxStyle.Information)
         End Try
@@ -524,8 +521,8 @@ Public Class Form1
                 ' With an empty ConDisConnect a rule fires only if both flags are "False". On
                 ' CONNECT, arr(1) = "True" is enough, and on DISCONNECT, arr(2) = "True" is
                 ' enough; the two Ifs below set the other flag for those cases.
-                OnConnectFits = CBool(IIf((ConDisConnect = "CONNECT" AndAlso arr(1) = "True") Or (ConDisConnect = String.Empty AndAlso arr(1) = "False"), True, False))
-                OnDisconnectFits = CBool(IIf((ConDisConnect = "DISCONNECT" AndAlso arr(2) = "True") Or (ConDisConnect = String.Empty AndAlso arr(2) = "False"), True, False))
+                OnConnectFits = (ConDisConnect = "CONNECT" AndAlso arr(1) = "True") Or (ConDisConnect = String.Empty AndAlso arr(1) = "False")
+                OnDisconnectFits = (ConDisConnect = "DISCONNECT" AndAlso arr(2) = "True") Or (ConDisConnect = String.Empty AndAlso arr(2) = "False")
                 If ConDisConnect = "DISCONNECT" AndAlso OnDisconnectFits Then
                     OnConnectFits = True
                 End If
@@ -550,14 +547,9 @@ Public Class Form1
                                             Dim Caller As String = String.Empty
                                             Dim Receiver As String = String.Empty
                                             Select Case (myCallInfo.Type.ToUpper)
-                                                Case "CALL"
-                                                    ' In both branches, Von ends up as myCallInfo.Caller
-                                                    ' and An as myCallInfo.Receiver.
-                                                    Caller = (IIf(myCallInfo.Type = "CALL", myCallInfo.Caller, myCallInfo.Receiver)).ToString
-                                                    Receiver = (IIf(myCallInfo.Type = "CALL", myCallInfo.Receiver, myCallInfo.Caller)).ToString
-                                                Case "RING"
-                                                    Caller = (IIf(myCallInfo.Type = "CALL", myCallInfo.Receiver, myCallInfo.Caller)).ToString
-                                                    Receiver = (IIf(myCallInfo.Type = "CALL", myCallInfo.Caller, myCallInfo.Receiver)).ToString
+                                                Case "CALL", "RING"
+                                                    Caller = myCallInfo.Caller
+                                                    Receiver = myCallInfo.Receiver
                                             End Select
                                             Select Case ConDisConnect
                                                 Case String.Empty
@@ -581,14 +573,13 @@ Public Class Form1
                                         ' elevation.
                                         Case Else
                                             Dim StartInfo As ProcessStartInfo
-                                            Dim myProcess As Process
                                             Try
                                                 StartInfo = New ProcessStartInfo(arr(5), arr(6).Trim)
                                                 StartInfo.UseShellExecute = True
                                                 If CBool(arr(7)) Then
                                                     StartInfo.Verb = "runas"
                                                 End If
-                                                myProcess = Process.Start(StartInfo)
+                                                Process.Start(StartInfo)
                                             Catch ex As Exception
                                                 MsgBox("Ausführung nicht möglich." & ControlChars.CrLf & ControlChars.CrLf & "Details:" & vbNewLine & ex.Message, MsgBoxStyle.Critical)
                                             End Try
