@@ -56,12 +56,11 @@ Module IniFunctions
                                ByVal key As String, _
                                ByVal defVal As String) As String
         'Returns a string from your INI file
-        Dim intCharCount As Integer
         Dim objResult As New System.Text.StringBuilder(MAX_ENTRY)
 
 
-        ' A missing section or key returns defVal. The character count is not used.
-        intCharCount = GetPrivateProfileString( _
+        ' A missing section or key returns defVal.
+        GetPrivateProfileString( _
                         section, _
                         key, _
                         defVal, _
@@ -85,24 +84,16 @@ Module IniFunctions
                               ByVal section As String, _
                               ByVal key As String) As Boolean
         'Delete a Key from your INI file
-        Dim intRet As Integer
-        Dim strNull As String = Nothing
-
         ' Passing Nothing as the value removes the key.
-        intRet = WritePrivateProfileString(section, key, strNull, Filename)
-        Return Not (0 = intRet)
+        Return Not (0 = WritePrivateProfileString(section, key, Nothing, Filename))
     End Function
 #End Region
 #Region " Loescht die gesamte Section aus der INI-Datei "
     Public Function DeleteSection(ByVal Filename As String, _
                                 ByVal section As String) As Boolean
         'Delete a Section from your INI file
-        Dim intRet As Integer
-        Dim strNull As String = Nothing
-
         'wow crazy that WritePrivateProfileSection() works.
-        intRet = WritePrivateProfileSection(section, strNull, Filename)
-        Return Not (0 = intRet)
+        Return Not (0 = WritePrivateProfileSection(section, Nothing, Filename))
     End Function
 #End Region
 #Region " Gibt alle Section einer INI-Datei zurück "
@@ -220,8 +211,7 @@ Module IniFunctions
 
         Dim myArray As New System.Collections.Generic.List(Of String)
         ' The names come in the ANSI code page, the one of the A functions.
-        Dim encoder As System.Text.Encoding = System.Text.Encoding.Default
-        Dim uTF8Decode As System.Text.Decoder = encoder.GetDecoder
+        Dim ansiDecoder As System.Text.Decoder = System.Text.Encoding.Default.GetDecoder
 
         firstRead = 0
         'At this point we have a character array with names of either the 
@@ -232,7 +222,7 @@ Module IniFunctions
                 ' fill only its front.
                 ReDim convbuf((xr - firstRead) - 1)
 
-                myArray.Add(New String(convbuf, 0, uTF8Decode.GetChars(workBuf, firstRead, (xr - firstRead), convbuf, 0)))
+                myArray.Add(New String(convbuf, 0, ansiDecoder.GetChars(workBuf, firstRead, (xr - firstRead), convbuf, 0)))
 
                 'We reset the firstpos to be at the next value
                 firstRead = xr + 1

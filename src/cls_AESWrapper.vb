@@ -13,7 +13,6 @@ Public Class cls_AESWrapper
     ''' <returns>The encrypted text Base64 encoded.</returns>
     ''' <remarks></remarks>
     Public Shared Function Encrypt(ByVal TextToEncrypt As String, ByVal Passphrase As String, ByRef Base64IV As String) As String
-        Dim encodedBytes As Byte()
         Dim myAes As New AesManaged()
         Dim sha As New SHA256Managed()
 
@@ -41,7 +40,6 @@ Public Class cls_AESWrapper
             ' give 6 bytes, padded to one 16-byte block, which is 24 Base64 characters.
             cs.FlushFinalBlock()
 
-            ReDim encodedBytes(encodeStream.Length - 1)
             Encrypt = Convert.ToBase64String(encodeStream.ToArray)
 
             encodeStream.Close()

@@ -3,7 +3,7 @@ Imports System.Net.Mail
 Public Class cls_SMTPMail
 
     'Private Fields     
-    Private oSMTP As New SmtpClient
+    Private oSMTP As SmtpClient
 
     ''' <summary>Class that holds all neccessary Info to send a Mail via SMTP</summary>
     ''' <remarks></remarks>
@@ -41,7 +41,7 @@ Public Class cls_SMTPMail
             ' Send errors only show a message box; the caller is not told the mail failed.
             oSMTP.Send(oMsg)
         Catch ex As Exception
-            MsgBox("Fehler beim Senden der Email: " & ex.Message.ToString)
+            MsgBox("Fehler beim Senden der Email: " & ex.Message)
         End Try
     End Sub
 

@@ -204,8 +204,7 @@ Module mod_Global
                 lvg.Header = CStr(groupElement.Element("Header"))
 
                 'Gruppe hinzufuegen
-                Dim grpTmp As ListViewGroup = lvg
-                LV.Groups.Add(grpTmp)
+                LV.Groups.Add(lvg)
 
                 'Alle "Item"-Elemente der Gruppe durchlaufen
                 For Each itemElement As XElement In groupElement.Descendants("Item")
@@ -213,10 +212,10 @@ Module mod_Global
                     'neue ListViewItems erzeugen und die verschiedenen Spalteninhalte aufarbeiten
                     LV.Items.Add(New ListViewItem( _
                         (From SubE As XElement In itemElement.Descendants("Text") _
-                        Select CStr(SubE.Value)) _
+                        Select SubE.Value) _
                         .ToArray(), _
                             CInt(itemElement.Element("ImageIndex")), _
-                            grpTmp))
+                            lvg))
 
                 Next
 
