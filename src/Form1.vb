@@ -537,7 +537,7 @@ Public Class Form1
                             If myCallInfo.Caller.StartsWith(arr(3).Trim(Wildcard)) AndAlso myCallInfo.Receiver.StartsWith(arr(4).Trim(Wildcard)) Then
                                 ' Regel trifft zu
                                 Try
-                                    Select Case arr(5) 'Aktion ausfhren
+                                    Select Case arr(5) 'Aktion ausführen
                                         Case "Email versenden"
                                             Const EMAIL_SIGNATURE As String = vbNewLine & vbNewLine & "Mit freundlichen Grüßen," & vbNewLine & vbNewLine & "Fritzbox Anrufmonitor"
                                             ' The stored password is kept encrypted and is
